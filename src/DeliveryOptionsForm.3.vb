@@ -14,7 +14,7 @@ Partial Public Class DeliveryOptionsForm
 #Region "メンバー変数"
 
     ''' <summary>開始モード</summary>
-    Private m_startMode As Integer = 0
+    Friend m_startMode As Integer = 0
 
     ''' <summary>
     ''' The field initializer gives every constructor a service, including the one that takes a

@@ -756,7 +756,7 @@ Public Class LabelOptionsService
 
         Dim dt As New DataTable
         Dim sb As New System.Text.StringBuilder
-        Using query As PreparedQuery = Nothing
+        Dim query As PreparedQuery = Nothing
             Try
                 sb.AppendLine(" SELECT YpkSizRngCod FROM T050YpkSiz ")
                 sb.AppendLine(" WHERE SysDelFlg = '0' ")
@@ -802,7 +802,7 @@ Public Class LabelOptionsService
             Catch ex As Exception
                 Throw ex
             End Try
-        End Using
+        If query IsNot Nothing Then query.Dispose()
 
         HoreiSbt = horei
 
@@ -843,7 +843,7 @@ Public Class LabelOptionsService
             Dim wkDt As New DataTable
             Dim sb As New System.Text.StringBuilder
 
-            Using query As PreparedQuery = Nothing
+            Dim query As PreparedQuery = Nothing
                 sb.AppendLine(" SELECT ")
                 sb.AppendLine("  M.code_no as [VALUE] ")
                 sb.AppendLine(" ,M.code_nm as [TEXT]  ")
@@ -877,7 +877,7 @@ Public Class LabelOptionsService
                 Catch ex As Exception
                     Throw ex
                 End Try
-            End Using
+            If query IsNot Nothing Then query.Dispose()
         End If
 
         Return retDt
@@ -2264,14 +2264,14 @@ Public Class LabelOptionsService
         If sWhere.Equals(String.Empty) = False Then
             sql.AppendLine(" AND " & sWhere)
         End If
-        Using query As PreparedQuery = Nothing
+        Dim query As PreparedQuery = Nothing
             Try
                 query = dAccess.CreatePreparedQuery(sql.ToString)
                 query.ExecuteNoQuery()
             Catch ex As Exception
                 Throw ex
             End Try
-        End Using
+        If query IsNot Nothing Then query.Dispose()
 
     End Sub
 
@@ -3200,7 +3200,7 @@ Public Class LabelOptionsService
         ' Only this machine's rows for this process id are removed, so other machines and the _U
         ' and _UI sets do not interfere.
         Dim sql As New StringBuilder
-        Using query As PreparedQuery = Nothing
+        Dim query As PreparedQuery = Nothing
             sql.AppendLine("DELETE FROM T070WrkTblFwdDat")
             sql.AppendLine("WHERE machine_id = " & SqlHelper.GetSqlCharForString(jp.pelrora.LabelPrintClient.Z01I01V01.Configuration.SystemContext.MachineId))
             sql.AppendLine("AND process_id = " & SqlHelper.GetSqlCharForString(argPROCESS_ID))
@@ -3212,7 +3212,7 @@ Public Class LabelOptionsService
             Catch ex As Exception
                 Throw ex
             End Try
-        End Using
+        If query IsNot Nothing Then query.Dispose()
 
     End Sub
 
@@ -3226,7 +3226,7 @@ Public Class LabelOptionsService
     Private Sub InsertT070WrkTblFwdDat(ByVal dAccess As DataAccess, ByVal argData As DataTable, ByVal argPROCESS_ID As String)
 
         Dim sql As New StringBuilder
-        Using query As PreparedQuery = Nothing
+        Dim query As PreparedQuery = Nothing
             ' A copy is extended, so the caller's table does not gain machine_id and process_id
             ' columns.
             Dim dataForSQL As DataTable = argData.Copy
@@ -3265,7 +3265,7 @@ Public Class LabelOptionsService
             Catch ex As Exception
                 Throw ex
             End Try
-        End Using
+        If query IsNot Nothing Then query.Dispose()
 
     End Sub
 
@@ -3328,7 +3328,7 @@ Public Class LabelOptionsService
         Dim ret As New DataTable
         Dim dt As New DataTable
         Dim sql As New StringBuilder
-        Using query As PreparedQuery = Nothing
+        Dim query As PreparedQuery = Nothing
             sql.AppendLine(" SELECT              ")
             sql.AppendLine(" *           ")
             sql.AppendLine(" FROM  T070PrtLblCnfMst    ")
@@ -3348,7 +3348,7 @@ Public Class LabelOptionsService
             Catch ex As Exception
                 Throw ex
             End Try
-        End Using
+        If query IsNot Nothing Then query.Dispose()
 
         Return ret
 
