@@ -15,12 +15,12 @@
 '   Zone: sender prefecture (sashidashi_ken_jis) and destination prefecture (todoke_jis_cd first 2
 '   characters) equal → 1, |difference| <= 5 → 2, else 3. No rate fits (Result False) for an
 '   unknown size, a missing or non-numeric prefecture, or a cold parcel larger than 120.
-'   Registered / security (kakitome_security_sbt "1" / "2"): 435 / 380 → horei_amn.
+'   Registered / security (kakitome_security_sbt "1" / "2"): 435 / 380 → Warimashi_amn.
 '   Cash on delivery (daibiki_sbt or tudodai_sbt "1"), by goods amount + its tax:
 '   up to 10000 → 260, 30000 → 400, 100000 → 600, above → 770 → Daibiki_hikikae_amn.
-'   Kihonryokin = base × pieces (at least 1), Warimashi = cold × pieces, round trip (oufuku_sbt "1")
-'   fukurounchin = Kihonryokin. Unchin = Kihonryokin + Warimashi; Yuubinsyokei = Unchin +
-'   fukurounchin + horei + Daibiki_hikikae = Ryosyu; unchinshohizei = Ryosyu * 10 \ 110.
+'   Kihonryokin = base × pieces (at least 1), horei (cold) = cold × pieces, round trip (oufuku_sbt "1")
+'   fukurounchin = Kihonryokin. Unchin = Kihonryokin + horei; Yuubinsyokei = Unchin +
+'   fukurounchin + Warimashi + Daibiki_hikikae = Ryosyu; unchinshohizei = Ryosyu * 10 \ 110.
 '
 ' Mail (YubinUnchinParameter), by yubin_sbt; the tier is the first whose limit >= the weight
 ' (shohin_jyuryo_amn, g) and sikichi_jyuryo_amn is that limit:
@@ -190,22 +190,22 @@ Namespace jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 
             Dim r As New YuPackUnchinResult
             r.Kihonryokin_amn = baseRates(zone - 1) * pieces
-            r.Warimashi_amn = cold * pieces
-            r.Unchin_amn = r.Kihonryokin_amn + r.Warimashi_amn
+            r.horei_amn = cold * pieces
+            r.Unchin_amn = r.Kihonryokin_amn + r.horei_amn
             If Trimmed(p.oufuku_sbt) = "1" Then
                 r.fukurounchin_amn = r.Kihonryokin_amn
             End If
 
             Dim security As Integer = 0
             If YuPackSecurity.TryGetValue(Trimmed(p.kakitome_security_sbt), security) Then
-                r.horei_amn = security
+                r.Warimashi_amn = security
             End If
 
             If Trimmed(p.daibiki_sbt) = "1" OrElse Trimmed(p.tudodai_sbt) = "1" Then
                 r.Daibiki_hikikae_amn = CashOnDeliveryFee(CLng(p.daibiki_shinadai_kingaku) + p.daibiki_shinashohizei_kingaku)
             End If
 
-            r.Yuubinsyokei_amn = r.Unchin_amn + r.fukurounchin_amn + r.horei_amn + r.Daibiki_hikikae_amn
+            r.Yuubinsyokei_amn = r.Unchin_amn + r.fukurounchin_amn + r.Warimashi_amn + r.Daibiki_hikikae_amn
             r.Ryosyu_amn = r.Yuubinsyokei_amn
             r.unchinshohizei_amn = r.Ryosyu_amn * 10 \ 110
             r.Result = True
