@@ -75,7 +75,7 @@ Namespace Forms
                     result = DialogResult.OK
                 End If
             Catch ex As Exception
-                result = DialogResult.Cancel
+                Utility.WriteErrLog.WriteErrLog(ex, False)
             End Try
             Try
                 BeginInvoke(New Action(Of DialogResult)(AddressOf CloseWith), result)
