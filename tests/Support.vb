@@ -3,6 +3,9 @@ Imports System.Reflection
 Imports System.Runtime.ExceptionServices
 Imports Mono.Data.Sqlite
 
+' The screens share one display and the database setting is the AppDomain's, so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' A fresh database made from db/*.sql in a temporary folder; the program's DatabaseFile setting
 ''' (|DataDirectory|LabelPrint.db) points at it for as long as the test runs.
@@ -41,6 +44,11 @@ Friend NotInheritable Class TestDb
         Return table
     End Function
 
+    ''' <summary>Registers these shipments, and only these, for the screen.</summary>
+    Public Sub Register(ByVal ParamArray kanriNos() As String)
+        Execute("DELETE FROM T070WrkTblFwdDat; " & String.Join(" ", kanriNos.Select(Function(k, i) String.Format("INSERT INTO T070WrkTblFwdDat VALUES ('MACHINE01', '420107H02P01V02', {0}, '{1}');", i + 1, k))))
+    End Sub
+
     ''' <summary>The columns of every shipment, joined over the three tables, ordered by kanri_no.</summary>
     Public Function Shipments() As DataTable
         Return Query("SELECT * FROM T070DpcPlnTrxHer_1 JOIN T070DpcPlnTrxHer_2 USING (kanri_no) JOIN T070DpcPlnTrxHer_3 USING (kanri_no) ORDER BY kanri_no")
@@ -74,6 +82,14 @@ Friend Module Ui
         form.Show()
         Application.DoEvents()
         Return form
+    End Function
+
+    ''' <summary>Presses 更新, answers its dialogs in turn and returns their texts.</summary>
+    Public Function PressUpdate(ByVal form As DeliveryOptionsForm, ByVal ParamArray answers() As DialogResult) As List(Of String)
+        Using d As New Dialogs(answers)
+            form.btnUpdate.PerformClick()
+            Return d.Messages
+        End Using
     End Function
 
 End Module
