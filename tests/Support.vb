@@ -15,10 +15,11 @@ Friend NotInheritable Class TestDb
     Private ReadOnly m_file As String
 
     Public Sub New()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "bulkupd-" & Guid.NewGuid().ToString("N"))
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "bulkupd-tests")
         Directory.CreateDirectory(folder)
         AppDomain.CurrentDomain.SetData("DataDirectory", folder)
         m_file = Path.Combine(folder, "LabelPrint.db")
+        File.Delete(m_file)
         For Each part As String In {"schema", "master", "sample"}
             Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "db", part & ".sql")))
         Next
