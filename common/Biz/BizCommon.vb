@@ -59,9 +59,9 @@ Namespace Biz
             sql.AppendLine(" AND T.yubin_sbt = :yubin_sbt ")
             sql.AppendLine(" LIMIT 1 ")
             Using q As PreparedQuery = DataAccess.GetInstance().CreatePreparedQuery(sql.ToString())
-                q.SetString("com_member_id", IdOrDefault(argData.Head.com_member_id, SystemContext.ComMemberID))
-                q.SetString("com_pc_id", IdOrDefault(argData.Head.com_pc_id, SystemContext.ComPcID))
-                q.SetString("login_user_id", IdOrDefault(argData.Head.login_user_id, SystemContext.LoginUserID))
+                q.SetString("com_member_id", T070PrtLblCnfMst.IdOrDefault(argData.Head.com_member_id, SystemContext.ComMemberID))
+                q.SetString("com_pc_id", T070PrtLblCnfMst.IdOrDefault(argData.Head.com_pc_id, SystemContext.ComPcID))
+                q.SetString("login_user_id", T070PrtLblCnfMst.IdOrDefault(argData.Head.login_user_id, SystemContext.LoginUserID))
                 q.SetString("yubin_sbt", argData.Head.yubin_sbt)
                 q.Fill(argOfficeZen)
             End Using
@@ -127,7 +127,7 @@ Namespace Biz
 
             Dim transmit As New DataTable
             Using q As PreparedQuery = DataAccess.GetInstance().CreatePreparedQuery(sql.ToString())
-                q.SetString("com_member_id", IdOrDefault(argData.Head.com_member_id, SystemContext.ComMemberID))
+                q.SetString("com_member_id", T070PrtLblCnfMst.IdOrDefault(argData.Head.com_member_id, SystemContext.ComMemberID))
                 q.SetString("yubin_sbt", argData.Head.yubin_sbt)
                 If haitatsushiteiSbt.Length > 0 Then
                     q.SetString("haitatsushitei_sbt", haitatsushiteiSbt)
@@ -143,13 +143,6 @@ Namespace Biz
             argOffice = office.Rows(0)
             argDaibikiCode = Utility.DBHelper.GetString(argOffice("nikkei_syukei_cd")).Trim()
             Return True
-        End Function
-
-        Private Shared Function IdOrDefault(ByVal argValue As String, ByVal argDefault As String) As String
-            If String.IsNullOrEmpty(argValue) OrElse argValue.Trim().Length = 0 Then
-                Return argDefault
-            End If
-            Return argValue
         End Function
 
     End Class

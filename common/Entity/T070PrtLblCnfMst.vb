@@ -87,7 +87,8 @@ Namespace Entity
             Return dt
         End Function
 
-        Private Shared Function IdOrDefault(ByVal argValue As String, ByVal argDefault As String) As String
+        ''' <summary>The id, or argDefault when it is empty or blank.</summary>
+        Friend Shared Function IdOrDefault(ByVal argValue As String, ByVal argDefault As String) As String
             If String.IsNullOrEmpty(argValue) OrElse argValue.Trim().Length = 0 Then
                 Return argDefault
             End If
