@@ -269,6 +269,7 @@ Partial Public Class DeliveryOptionsForm
         ' m_UpdateMode is True only while CheckGroup runs and is reset on both exits.
         Me.m_UpdateMode = True
         Me.m_ErrorMsg = New StringBuilder
+        Me.m_ErrorCheck = False
         If Not Me.CheckGroup() Then
             Me.m_UpdateMode = False
             Exit Sub
@@ -508,8 +509,8 @@ Partial Public Class DeliveryOptionsForm
                 Return
             End If
         End If
-        ' The flag is cleared on every path past the warning, so the next click starts without
-        ' a stale flag.
+        ' The flag is cleared on every path past the warning, and renewed with m_ErrorMsg when a
+        ' click starts, so a click that CheckGroup stops leaves no stale flag for the next one.
         m_ErrorCheck = False
         If MessageBox.Show(MessageManger.GetMessage("I0742010031"), "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
             Return

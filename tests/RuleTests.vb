@@ -70,6 +70,25 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub AClickStoppedByACheckLeavesNoWarningForTheNextClick()
+        ' The parcel's delivery date precedes the dispatch date of the first click, which warns.
+        m_db.Execute("UPDATE T070DpcPlnTrxHer_2 SET haitatsushitei_ymd = strftime('%Y%m%d', 'now', 'localtime', '+2 days'), haitatsushitei_zon_kbn = '51' WHERE kanri_no = '100000000003'")
+        Ui.Run(Sub()
+                   Dim f As DeliveryOptionsForm = Ui.OpenScreen()
+                   f.chkEtc.Checked = True
+                   f.chkHassoYoteiYMD.Checked = True
+                   f.txtHassoYoteiYMD.Text = Date.Today.AddDays(4).ToString("yyyy/MM/dd")
+                   f.chkTochakuKigenYMD.Checked = True
+                   f.txtTochakuKigenYMD.Text = "20261232"
+                   Assert.Equal({"正しい日付を入力して下さい。"}, Ui.PressUpdate(f, DialogResult.OK))
+                   f.chkHassoYoteiYMD.Checked = False
+                   f.txtTochakuKigenYMD.Text = Date.Today.AddDays(8).ToString("yyyy/MM/dd")
+                   Assert.Equal({Confirm}, Ui.PressUpdate(f, DialogResult.No))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WeightLimitOfTheMailTypeIsInclusive()
         m_db.Register("100000000005", "100000000006")
         Ui.Run(Sub()
