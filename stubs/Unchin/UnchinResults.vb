@@ -29,18 +29,18 @@ Namespace jp.pelrora.LabelPrintClient.Z01I01V01.Utility
             End Set
         End Property
 
-        ''' <summary>Kihonryokin_amn + Warimashi_amn.</summary>
+        ''' <summary>Kihonryokin_amn + horei_amn.</summary>
         Public Property Unchin_amn As Integer
         ''' <summary>Return-trip charge.</summary>
         Public Property fukurounchin_amn As Integer
         ''' <summary>Base rate × pieces.</summary>
         Public Property Kihonryokin_amn As Integer
-        ''' <summary>Cold (chilled/frozen) surcharge × pieces.</summary>
-        Public Property Warimashi_amn As Integer
         ''' <summary>Registered / security fee.</summary>
+        Public Property Warimashi_amn As Integer
+        ''' <summary>Cold (chilled/frozen) surcharge × pieces.</summary>
         Public Property horei_amn As Integer
         Public Property Waribiki_amn As Integer
-        ''' <summary>Unchin + fukurounchin + horei + Daibiki_hikikae.</summary>
+        ''' <summary>Unchin + fukurounchin + Warimashi + Daibiki_hikikae.</summary>
         Public Property Yuubinsyokei_amn As Integer
         ''' <summary>Cash-on-delivery fee.</summary>
         Public Property Daibiki_hikikae_amn As Integer
