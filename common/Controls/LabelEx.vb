@@ -3,7 +3,7 @@ Namespace Controls
     ''' <summary>画面共通のラベル</summary>
     Public Class LabelEx
         Inherits Label
-        Implements IControlEx, System.ComponentModel.ISupportInitialize
+        Implements System.ComponentModel.ISupportInitialize
 
         ''' <summary>表示文字列 (Text と同じ)</summary>
         Public Property Value As String
@@ -18,16 +18,6 @@ Namespace Controls
         Public Property Group As String
 
         Public Property GuideText As String
-
-        Public ReadOnly Property Id As String Implements IControlEx.Id
-            Get
-                Return Name
-            End Get
-        End Property
-
-        Public Sub SetFocus() Implements IControlEx.SetFocus
-            Focus()
-        End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
