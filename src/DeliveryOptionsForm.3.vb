@@ -261,6 +261,9 @@ Partial Public Class DeliveryOptionsForm
                 matchFlg = True
             End If
         Next
+        If matchFlg Then
+            cmbSizeKbn.SelectedValue = sizeValue
+        End If
         If (matchFlg = False) And (sizeValue.Trim <> String.Empty) Then
         End If
     End Sub

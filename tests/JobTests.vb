@@ -52,6 +52,12 @@ Public Class JobTests
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
+                   ' The size list is reloaded, and the chosen size stays.
+                   f.chkEtc.Checked = True
+                   f.chkSizeKbn.Checked = True
+                   f.cmbSizeKbn.SelectedValue = "080"
+                   f.cmbMotoChakuSbt.SelectedValue = "1"
+                   Assert.Equal("080", f.cmbSizeKbn.SelectedValue)
                    f.cmbYubinSbt.SelectedValue = "3"
                    Assert.Equal({"0", "1", "2", "3"}, Values(f.cmbKakitomeSec))
                    f.cmbMotoChakuSbt.SelectedValue = "2"
