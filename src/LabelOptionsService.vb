@@ -286,7 +286,9 @@ Public Class LabelOptionsService
                         If bSizeEna Then
                             .chkSizeKbn.Enabled = True          'サイズ区分
                         Else
+                            .chkSizeKbn.Checked = False
                             .chkSizeKbn.Enabled = False
+                            .chkHaitatsuShiteiYMD1.Checked = False
                         End If
 
                         ' Boxes are unchecked as well as disabled, so a check hidden behind a

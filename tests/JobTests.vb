@@ -84,9 +84,11 @@ Public Class JobTests
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
                    f.chkEtc.Checked = True
+                   f.chkHaitatsuShiteiYMD1.Checked = True
                    f.cmbPrintNo.SelectedValue = "YPKT"
                    Assert.False(f.chkSizeKbn.Enabled)
                    Assert.False(f.chkHaitatsuShiteiYMD1.Enabled)
+                   Assert.False(f.chkHaitatsuShiteiYMD1.Checked)
                    f.cmbPrintNo.SelectedValue = "YP01"
                    Assert.True(f.chkSizeKbn.Enabled)
                    Assert.True(f.chkHaitatsuShiteiYMD1.Enabled)
