@@ -254,8 +254,7 @@ Partial Public Class DeliveryOptionsForm
                             If strDaibikiMatomeKbn = "2" Then
                                 Dim daibiki_shinadai_kingaku As Decimal = 0
                                 ' Builds ((ungrouped and amount > limit) or (grouped and
-                                ' yuso_kosu_eda_no = 1)). Only the ungrouped half compares the
-                                ' amount.
+                                ' yuso_kosu_eda_no = 1 and amount > limit)).
                                 sb.AppendLine(" and ((")
                                 sb.AppendLine(" yuso_kosu_syuyaku_no is null ")
                                 Select Case data.Head.kakitome_security_sbt
@@ -274,6 +273,7 @@ Partial Public Class DeliveryOptionsForm
                                 sb.AppendLine(" ) or (")
                                 sb.AppendLine(" not yuso_kosu_syuyaku_no is null ")
                                 sb.AppendLine(" and yuso_kosu_eda_no = 1")
+                                sb.AppendLine(" and daibiki_shinadai_kingaku > " & daibiki_shinadai_kingaku.ToString)
                                 sb.AppendLine(" )) ")
                             Else
                                 Dim daibiki_shinadai_kingaku As Decimal = 0

@@ -134,6 +134,21 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub GroupedCashOnDeliveryWithinTheLimitIsNotRefused()
+        ' The office sums cash on delivery by group ("2"); the parcel leads a group with 1000 yen.
+        m_db.Register("100000000001")
+        m_db.Execute("UPDATE T021Office SET nikkei_syukei_cd = '2'; UPDATE T070DpcPlnTrxHer_1 SET daibiki_sbt = '1' WHERE kanri_no = '100000000001'; UPDATE T070DpcPlnTrxHer_2 SET yuso_kosu_syuyaku_no = 'G1', yuso_kosu_eda_no = 1 WHERE kanri_no = '100000000001'; UPDATE T070DpcPlnTrxHer_3 SET daibiki_matome_kbn = '2', daibiki_shinadai_kingaku = 1000 WHERE kanri_no = '100000000001'")
+        Ui.Run(Sub()
+                   Dim f As DeliveryOptionsForm = Ui.OpenScreen()
+                   f.chkPrintNo.Checked = True
+                   f.cmbMotoChakuSbt.SelectedValue = "2"
+                   f.cmbPrintNo.SelectedValue = "YP02"
+                   Assert.Equal({Confirm}, Ui.PressUpdate(f, DialogResult.No))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub YuPacketWithoutAnyContractIsRefused()
         m_db.Register("100000000007")
         m_db.Execute("DELETE FROM T021TransmitData WHERE yubin_sbt = '9'")
