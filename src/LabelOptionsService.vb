@@ -1559,7 +1559,7 @@ Public Class LabelOptionsService
                             Case 1
                                 sbWhere_input.AppendLine(" and yubin_sbt = '9' and haitatsushitei_sbt <> '0'  ")
                             Case 2
-                                sbWhere_input.AppendLine(" and yubin_sbt <> '9' or (yubin_sbt = '9' and haitatsushitei_sbt = '0')  ")
+                                sbWhere_input.AppendLine(" and (yubin_sbt <> '9' or (yubin_sbt = '9' and haitatsushitei_sbt = '0'))  ")
                         End Select
 
                         Dim dt As DataTable = Nothing
@@ -1568,7 +1568,7 @@ Public Class LabelOptionsService
                         ' haitatsushitei_sbt 6, 7 or 8 are left out.
                         dt = GetPrtLblCnfMst(workData.Head.print_no)
                         '送り状窓口コードに対応するＴ070を取得
-                        If Core.ReplaceNullValueAsString(dt.Rows(0)("fuka_service_kbn"), String.Empty).Trim.Equals("0") Then
+                        If dt.Rows.Count > 0 AndAlso Core.ReplaceNullValueAsString(dt.Rows(0)("fuka_service_kbn"), String.Empty).Trim.Equals("0") Then
                             '配達指定種別でゆうパケット枠一般を設定している場合非対象
                             '(６：ゆうメール配達指定不可該当の場合＋郵便ふか付サービスを使用しない)
                             sbWhere_input.AppendLine(" and haitatsushitei_sbt not in ('6','7','8') ")
@@ -2953,7 +2953,7 @@ Public Class LabelOptionsService
             If paramYP.daibiki_sbt.Equals("0") AndAlso _
                paramYP.tudodai_sbt.Equals("0") Then
                 paramYP.daibiki_shinashohizei_kingaku = 0
-            ElseIf Integer.TryParse(data.Head.daibiki_shinainshizei_kingaku, NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, yuso_kosu) = False Then
+            ElseIf Integer.TryParse(data.Head.daibiki_shinashohizei_kingaku, NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, yuso_kosu) = False Then
                 paramYP.daibiki_shinashohizei_kingaku = 0
             Else
                 paramYP.daibiki_shinashohizei_kingaku = yuso_kosu

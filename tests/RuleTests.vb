@@ -177,6 +177,46 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub YuPacketWithoutThicknessSkipsMailWithoutASize()
+        m_db.Register("100000000005")
+        Ui.Run(Sub()
+                   Dim f As DeliveryOptionsForm = Ui.OpenScreen()
+                   f.chkPrintNo.Checked = True
+                   f.cmbYubinSbt.SelectedValue = "9"
+                   f.cmbPrintNo.SelectedValue = "PK01"
+                   Assert.Equal({Refused, Confirm, "1件中0件を更新しました。（更新できなかったデータ：1件）"}, Ui.PressUpdate(f, DialogResult.OK, DialogResult.Yes, DialogResult.OK))
+               End Sub)
+        Assert.Equal("3", m_db.Shipments().Rows(4)("yubin_sbt"))
+    End Sub
+
+    <Fact>
+    Public Sub YuPacketLabelTypeGoneFromTheMasterStillUpdates()
+        m_db.Register("100000000007")
+        Ui.Run(Sub()
+                   Dim f As DeliveryOptionsForm = Ui.OpenScreen()
+                   f.chkPrintNo.Checked = True
+                   f.cmbYubinSbt.SelectedValue = "9"
+                   f.cmbPrintNo.SelectedValue = "PK01"
+                   m_db.Execute("DELETE FROM T070PrtLblCnfMst WHERE comprint_no = 'PK01'")
+                   Assert.Equal({Confirm, "1件中1件を更新しました。（更新できなかったデータ：0件）"}, Ui.PressUpdate(f, DialogResult.Yes, DialogResult.OK))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CashOnDeliveryFeeCountsTheGoodsAndTheirConsumptionTax()
+        ' 9500 yen of goods and 950 yen of tax pass the 10000 yen tier of the fee.
+        m_db.Execute("UPDATE T070DpcPlnTrxHer_1 SET daibiki_sbt = '1'; UPDATE T070DpcPlnTrxHer_3 SET daibiki_matome_kbn = '1', daibiki_shinadai_kingaku = 9500, daibiki_shinashohizei_kingaku = 950, daibiki_shinainshizei_kingaku = 0")
+        Ui.Run(Sub()
+                   Dim f As DeliveryOptionsForm = Ui.OpenScreen()
+                   f.chkEtc.Checked = True
+                   f.chkSizeKbn.Checked = True
+                   f.cmbSizeKbn.SelectedValue = "080"
+                   Assert.Equal("4件中4件を更新しました。（更新できなかったデータ：0件）", Ui.PressUpdate(f, DialogResult.Yes, DialogResult.OK).Last())
+               End Sub)
+        Assert.Equal(400L, m_db.Shipments().Rows(0)("daibiki_hikikae_amn"))
+    End Sub
+
+    <Fact>
     Public Sub MailPostageFollowsTheWeightTierAndAMissingWeightClearsIt()
         m_db.Register("100000000005", "100000000006")
         m_db.Execute("UPDATE T070DpcPlnTrxHer_2 SET shohin_jyuryo_amn = NULL, shikii_jyuryo = 500 WHERE kanri_no = '100000000006'")

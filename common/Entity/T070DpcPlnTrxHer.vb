@@ -49,7 +49,7 @@ Namespace Entity
             Public yupack_seisakuwari_kbn As String = String.Empty
             Public daibiki_matome_kbn As String = String.Empty
             Public daibiki_shinadai_kingaku As String = String.Empty
-            Public daibiki_shinainshizei_kingaku As String = String.Empty
+            Public daibiki_shinashohizei_kingaku As String = String.Empty
         End Class
 
         ''' <summary>Rows of T070DpcPlnTrxHer_1 with primary_key (= kanri_no).</summary>
