@@ -2774,15 +2774,15 @@ Public Class LabelOptionsService
 
                     Dim drT070MemberLinDic As DataRow = Entity.T070MemberLinDic.GetMemberLinDic(data.Head.com_member_id, data.Head.com_pc_id, data.Head.login_user_id)
                     ' siten_ren_kahi_kbn "1" takes the codes from the branch office table, "2"
-                    ' from the transmit data. Other values disable pricing.
-                    If drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "1" Then
+                    ' from the transmit data. Other values, or no link, disable pricing.
+                    If drT070MemberLinDic IsNot Nothing AndAlso drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "1" Then
                         '〇遷移先が連動処理の場合
 
                         '連動処理
                         '支店連携拠点取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
                         DaibikiKahi = Biz.BizCommon.GetDaibikiKbnShitenCyokusetsu(data, drT021Office, dtT021TransmitData, drT021OfficeZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Unchin)
 
-                    ElseIf drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "2" Then
+                    ElseIf drT070MemberLinDic IsNot Nothing AndAlso drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "2" Then
                         '〇遷移先が動態の場合
 
                         '旧動態処理

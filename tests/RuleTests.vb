@@ -235,7 +235,8 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ParcelWithoutARateGetsNoPostage()
+    Public Sub ParcelWithoutARateOrWithoutItsBranchLinkGetsNoPostage()
+        m_db.Execute("UPDATE T070DpcPlnTrxHer_1 SET input_kbn = '7' WHERE kanri_no = '100000000004'; DELETE FROM T070MemberLinDic")
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
@@ -247,12 +248,14 @@ Public Class RuleTests
         ' Size 140 has no chilled rate; the others are priced with the chilled surcharge.
         Assert.Equal(0L, rows.Rows(2)("unchin_amn"))
         Assert.True(CLng(rows.Rows(0)("horei_amn")) > 0)
+        ' A record entered through a branch link whose link is gone cannot be priced.
+        Assert.Equal(0L, rows.Rows(3)("unchin_amn"))
     End Sub
 
     <Fact>
     Public Sub FailedPostageRollsBackTheWholeUpdate()
-        ' A record entered through a branch link whose link is gone cannot be priced.
-        m_db.Execute("UPDATE T070DpcPlnTrxHer_1 SET input_kbn = '7' WHERE kanri_no = '100000000004'; DELETE FROM T070MemberLinDic")
+        ' The database refuses the postage of the last shipment, after the others are priced.
+        m_db.Execute("CREATE TRIGGER refuse BEFORE UPDATE OF unchin_amn ON T070DpcPlnTrxHer_3 WHEN NEW.kanri_no = '100000000004' BEGIN SELECT RAISE(ABORT, 'refused'); END")
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
