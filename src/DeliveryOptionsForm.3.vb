@@ -230,11 +230,12 @@ Partial Public Class DeliveryOptionsForm
     End Sub
 
     Private Sub SearchDate(ByVal argControl As EditDate)
-        Dim dateForm As New SubDateForm
-        If dateForm.ShowDialog() = DialogResult.OK Then
-            ' The / in a custom format is the current culture's date separator.
-            argControl.Text = dateForm.SelectDate.ToString("yyyy/MM/dd")
-        End If
+        Using dateForm As New SubDateForm
+            If dateForm.ShowDialog() = DialogResult.OK Then
+                ' The / in a custom format is the current culture's date separator.
+                argControl.Text = dateForm.SelectDate.ToString("yyyy/MM/dd")
+            End If
+        End Using
     End Sub
 
     Public Sub setSize()

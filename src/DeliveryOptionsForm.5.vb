@@ -653,21 +653,21 @@ Partial Public Class DeliveryOptionsForm
 
                     ' lDate and hDate are CONSTANT01 and CONSTANT02 of master row ("59", "1").
                     ' The allowed range is from Now minus lDate days to Now plus hDate days.
-                    ' If the row is missing, the range check is skipped.
+                    ' If the row is missing, the range check is skipped, but the date is still
+                    ' read for the delivery window checks below.
                     Dim lDate As Integer = 0
                     Dim hDate As Integer = 0
                     Dim dtHaisoYoteiDd As Date
+                    If Not txtHassoYoteiYMD.Text.Trim() = String.Empty Then
+                        If txtHassoYoteiYMD.Text.Contains("/") Then
+                            dtHaisoYoteiDd = DBHelper.GetDateTime(txtHassoYoteiYMD.Value)
+                        Else
+                            dtHaisoYoteiDd = DBHelper.GetDateTime(DBHelper.GetInt(txtHassoYoteiYMD.Value).ToString("####/##/##"))
+                        End If
+                    End If
                     If Not drSigStgMst Is Nothing Then
                         lDate = DBHelper.GetInt(drSigStgMst.Item("CONSTANT01"))
                         hDate = DBHelper.GetInt(drSigStgMst.Item("CONSTANT02"))
-
-                        If Not txtHassoYoteiYMD.Text.Trim() = String.Empty Then
-                            If txtHassoYoteiYMD.Text.Contains("/") Then
-                                dtHaisoYoteiDd = DBHelper.GetDateTime(txtHassoYoteiYMD.Value)
-                            Else
-                                dtHaisoYoteiDd = DBHelper.GetDateTime(DBHelper.GetInt(txtHassoYoteiYMD.Value).ToString("####/##/##"))
-                            End If
-                        End If
 
                         ' Date.Now carries the time of day, while the entered date is at
                         ' midnight. So with lDate 3, a date exactly 3 days back is below the

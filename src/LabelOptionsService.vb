@@ -3052,7 +3052,7 @@ Public Class LabelOptionsService
             If Integer.TryParse(juryo_amn_STR, NumberStyles.Any Or NumberStyles.AllowThousands, System.Globalization.CultureInfo.CurrentCulture, shohin_jyuryo_amn) Then
                 ' TryParse accepts thousands separators, and the value is parsed again without
                 ' commas, so "1,200" becomes 1200. A value that does not parse is passed as 0.
-                shohin_jyuryo_amn = Integer.Parse(juryo_amn_STR.Replace(",", ""))
+                shohin_jyuryo_amn = Integer.Parse(juryo_amn_STR.Replace(",", ""), NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture)
 
                 ' With field_yobi03 "1", type 1 is priced at weight 0.
                 If data.Head.field_yobi03.Trim = "1" Then
@@ -3304,9 +3304,8 @@ Public Class LabelOptionsService
     ''' <returns>差出人情報</returns>
     ''' <remarks></remarks>
     Private Function GetT021OfficeData(ByVal lin_shop_cop_cd As String, ByVal lin_shop_cd As String) As DataTable
-        ' One-entry cache keyed on both codes. Before any lookup the cached codes are empty, so a
-        ' call with both codes empty returns m_OfficeData while it is still Nothing.
-        If lin_shop_cop_cd.Equals(m_lin_shop_cop_cd) = True AndAlso lin_shop_cd.Equals(m_lin_shop_cd) = True Then
+        ' One-entry cache keyed on both codes. The first call always looks up, whatever its codes.
+        If m_OfficeData IsNot Nothing AndAlso lin_shop_cop_cd.Equals(m_lin_shop_cop_cd) = True AndAlso lin_shop_cd.Equals(m_lin_shop_cd) = True Then
             Return m_OfficeData
         End If
 
