@@ -775,7 +775,7 @@ Public Class LabelOptionsService
                 query = DataAccess.GetInstance().CreatePreparedQuery(sb.ToString())
                 query.Fill(dt)
 
-                Dim kanmaFlg As String = String.Empty
+                Dim kanma As String = String.Empty
 
                 For Each dr As DataRow In dt.Rows
 
@@ -793,11 +793,11 @@ Public Class LabelOptionsService
                             Continue For
                     End Select
 
-                    ' kanmaFlg is empty before the first item and "," after it, so no leading
+                    ' kanma is empty before the first item and "," after it, so no leading
                     ' comma is written.
-                    horei = horei & kanmaFlg & "'" & hoken_sbt & "'"
+                    horei = horei & kanma & "'" & hoken_sbt & "'"
 
-                    kanmaFlg = ","
+                    kanma = ","
 
                 Next
 
@@ -1044,9 +1044,9 @@ Public Class LabelOptionsService
                 workData = _GetDataForPrintNo()
 
                 workData.Head.print_no = DBHelper.GetString(Me.Param.cmbPrintNo.SelectedValue).Trim
-                Dim msg As String = String.Empty
+                Dim sWhereHaitatsuShitei As String = String.Empty
                 ' haitatsushitei_sbt becomes "" for manual, "3" for types 7 and 8, and "0"
-                ' otherwise. msg limits which table 2 rows receive it.
+                ' otherwise. sWhereHaitatsuShitei limits which table 2 rows receive it.
                 Dim haitatsu_shitei_sbt As String = "0"
 
                 Dim htImptSetting As New Hashtable
@@ -1055,26 +1055,26 @@ Public Class LabelOptionsService
                 Select Case workData.Head.yubin_sbt
                     Case "0" '手動の時はクリア
                         haitatsu_shitei_sbt = String.Empty
-                        msg = " 1=1 "
+                        sWhereHaitatsuShitei = " 1=1 "
                     Case "1", "2", "3" '配達指定種別に「指定なし」を含む場合は対象外
-                        msg = " not haitatsushitei_sbt in ('0','1') "
+                        sWhereHaitatsuShitei = " not haitatsushitei_sbt in ('0','1') "
                     Case "7", "8" '速達郵便物配達前、高額な郵便物は『域内特例』のみ変更可能
                         haitatsu_shitei_sbt = "3"
-                        msg = " not haitatsushitei_sbt = '3' "
+                        sWhereHaitatsuShitei = " not haitatsushitei_sbt = '3' "
                     Case "9"
                         'ゆうパケット
                         '20150305
-                        msg = " not haitatsushitei_sbt in ('0','6','7','8') "
+                        sWhereHaitatsuShitei = " not haitatsushitei_sbt in ('0','6','7','8') "
                     Case Else
                         '上記意外は全部チェック対象
-                        msg = " 1=1 "
+                        sWhereHaitatsuShitei = " 1=1 "
                 End Select
                 htImptSetting.Add("haitatsushitei_sbt", haitatsu_shitei_sbt)
 
-                Dim motoChaku_daibiki_sbt As String
+                Dim daibiki_matome_kbn As String
                 ' The daily summary code decides which cash-on-delivery limits are used in the
                 ' filter below.
-                motoChaku_daibiki_sbt = getDaibikiMatomeKbn(workData)
+                daibiki_matome_kbn = getDaibikiMatomeKbn(workData)
 
 
                 'でーた整理
@@ -1219,14 +1219,14 @@ Public Class LabelOptionsService
 
                     '重量
                     If Me.Param.chkJuryo.Checked Then
-                        Dim JuryoDbnull As Object = DBNull.Value
+                        Dim JuryoValue As Object = DBNull.Value
                         If Not Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim.Equals(String.Empty) Then
                             ' Commas are removed before parsing, so "1,250" becomes 1250. A blank
                             ' value stores null, and text that is not a number throws, which rolls
                             ' the update back.
-                            JuryoDbnull = Decimal.Parse(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim)
+                            JuryoValue = Decimal.Parse(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim)
                         End If
-                        htitemDetail(2).Add("shohin_jyuryo_amn", JuryoDbnull)
+                        htitemDetail(2).Add("shohin_jyuryo_amn", JuryoValue)
                     End If
 
                     '配達指定ＹＭＤ１
@@ -1358,30 +1358,30 @@ Public Class LabelOptionsService
                             '郵便窓口特性を確認
                             '     窓口特性
                             Dim sbWhere_Yupac As New System.Text.StringBuilder
-                            ' sbYupac_str is both the separator and a flag: it is empty until the
-                            ' first condition is added.
-                            Dim sbYupac_str As String = String.Empty
+                            ' yupacSeparator is both the separator and a flag: it is empty until
+                            ' the first condition is added.
+                            Dim yupacSeparator As String = String.Empty
                             If Core.ReplaceNullValueAsString(dt.Rows(0)("yupac_kuko_shitei_kbn"), String.Empty).Equals("1") Then
-                                sbWhere_Yupac.AppendLine(sbYupac_str)
+                                sbWhere_Yupac.AppendLine(yupacSeparator)
                                 sbWhere_Yupac.AppendLine(" kukoriyo_kbn = '1' ")
-                                sbYupac_str = " or "
+                                yupacSeparator = " or "
                             End If
                             If Core.ReplaceNullValueAsString(dt.Rows(0)("yupac_golf_shitei_kbn"), String.Empty).Equals("1") Then
-                                sbWhere_Yupac.AppendLine(sbYupac_str)
+                                sbWhere_Yupac.AppendLine(yupacSeparator)
                                 sbWhere_Yupac.AppendLine(" leisure_kbn = '1' ")
-                                sbYupac_str = " or "
+                                yupacSeparator = " or "
                             End If
                             If Core.ReplaceNullValueAsString(dt.Rows(0)("yupac_ski_shitei_kbn"), String.Empty).Equals("1") Then
-                                sbWhere_Yupac.AppendLine(sbYupac_str)
+                                sbWhere_Yupac.AppendLine(yupacSeparator)
                                 sbWhere_Yupac.AppendLine(" leisure_kbn = '2' ")
-                                sbYupac_str = " or "
+                                yupacSeparator = " or "
                             End If
 
                             ' If the label type allows none of airport, golf or ski, records using
                             ' any of them are left out. Otherwise records must use at least one of
                             ' the allowed ones; for airport and ski that is "kukoriyo_kbn = '1' or
                             ' leisure_kbn = '2'".
-                            If sbYupac_str.Equals(String.Empty) Then
+                            If yupacSeparator.Equals(String.Empty) Then
                                 '空港、ゴルフ、スキー非対象
                                 sbWhere_input.AppendLine(" and (kukoriyo_kbn is null ")
                                 sbWhere_input.AppendLine(" or (not kukoriyo_kbn is null and kukoriyo_kbn <> '1'))")
@@ -1423,7 +1423,7 @@ Public Class LabelOptionsService
 
                     If workData.Head.daibiki_sbt = "1" Then
                         'B025902
-                        If motoChaku_daibiki_sbt = CStr(2) Then
+                        If daibiki_matome_kbn = CStr(2) Then
                             '日計短冊＝”1：発行する日計短冊集計コード＝”2：日付けを問わない)の場合
                             Dim sbWhere As New System.Text.StringBuilder
 
@@ -1641,11 +1641,11 @@ Public Class LabelOptionsService
                     '重量が指定されていない場合
                     If Me.Param.chkJuryo.Checked = False Then
                         '重量の範囲外はスキップ
-                        Dim IsJuryoSet As String = GetIsAvailableJuryo(workData.Head.yubin_sbt)
+                        Dim JuryoWhere As String = GetIsAvailableJuryo(workData.Head.yubin_sbt)
                         ' The clause limits the stored weight by type: type 1 allows null or up to
                         ' 3000, types 2 and 7 up to 50, types 3 and 8 up to 4000. Other types get
                         ' no clause.
-                        sbWhere_input.AppendLine(IsJuryoSet)
+                        sbWhere_input.AppendLine(JuryoWhere)
                     End If
                 End If
 
@@ -1817,10 +1817,10 @@ Public Class LabelOptionsService
                     ' its own table number.
                     sWherePrint = SetWhere(PrgId & "_U")
 
-                    ' msg is SQL here. Under SQL null logic, a row whose haitatsushitei_sbt is
-                    ' null fails "not ... in" and "not ... =", so it is updated only when msg is
-                    ' 1=1. For types 7 and 8, rows already at '3' are left out.
-                    UpdateTable(dAccess, 2, htImptSetting, sWherePrint.Replace("@", "2") & " and " & msg)
+                    ' Under SQL null logic, a row whose haitatsushitei_sbt is null fails "not ... in"
+                    ' and "not ... =", so it is updated only when sWhereHaitatsuShitei is 1=1. For
+                    ' types 7 and 8, rows already at '3' are left out.
+                    UpdateTable(dAccess, 2, htImptSetting, sWherePrint.Replace("@", "2") & " and " & sWhereHaitatsuShitei)
 
                     ' Tables with no collected columns are skipped, because UpdateTable needs at
                     ' least one SET item.
@@ -1837,15 +1837,15 @@ Public Class LabelOptionsService
 
                     'updateflgが立つようにする
                     For jcount1 As Integer = 0 To drTarget.Length - 1
-                        Dim sPram As String
+                        Dim sColumnName As String
 
                         ' Only the htitemDetail values are copied into the in-memory rows.
                         ' htImptSetting and htInputCharge are written to the database but not to
                         ' the rows handed to UpdateUnchin.
                         For i As Integer = 1 To 3
                             For jCount2 As Integer = 0 To htitemDetail(i).Count - 1
-                                sPram = htitemDetail(i).Keys(jCount2).ToString
-                                drTarget(jcount1)(sPram) = htitemDetail(i).Item(sPram)
+                                sColumnName = htitemDetail(i).Keys(jCount2).ToString
+                                drTarget(jcount1)(sColumnName) = htitemDetail(i).Item(sColumnName)
                             Next
                         Next
                         drTarget(jcount1)("updateflg") = "1"
@@ -1980,11 +1980,11 @@ Public Class LabelOptionsService
                                 '重量
                                 If Me.Param.chkJuryo.Checked Then
                                     flg_exist_other = True
-                                    Dim JuryoDbnull As Object = DBNull.Value
+                                    Dim JuryoValue As Object = DBNull.Value
                                     If Not Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim.Equals(String.Empty) Then
-                                        JuryoDbnull = Decimal.Parse(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim)
+                                        JuryoValue = Decimal.Parse(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty).Trim)
                                     End If
-                                    htitemDetail(2).Add("shohin_jyuryo_amn", JuryoDbnull)
+                                    htitemDetail(2).Add("shohin_jyuryo_amn", JuryoValue)
 
 
                                     '郵便区分がブランク"0"= 手動input_hojo_kbn) = 4
@@ -1996,11 +1996,11 @@ Public Class LabelOptionsService
                                     ' GetIsAvailableJuryo(Long) overload (a list of mail types),
                                     ' not the String overload (a filter clause). For 2000 the list
                                     ' is '1','3','4','8','9'; for 40 it holds all eight types.
-                                    Dim IsJuryo As String = Me.GetIsAvailableJuryo(Core.ReplaceNullValueAsLong(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty), 0))
-                                    If Not IsJuryo.Equals(String.Empty) Then
+                                    Dim JuryoYubinSbtList As String = Me.GetIsAvailableJuryo(Core.ReplaceNullValueAsLong(Me.Param.txtJuryo.Value.ToString.Replace(",", String.Empty), 0))
+                                    If Not JuryoYubinSbtList.Equals(String.Empty) Then
                                         ' Weight is applied only to non-manual types whose limit
                                         ' admits it.
-                                        sbWhere_input_other.AppendLine(" and yubin_sbt in (" & IsJuryo & ")")
+                                        sbWhere_input_other.AppendLine(" and yubin_sbt in (" & JuryoYubinSbtList & ")")
                                     End If
                                 End If
                             Case 6
@@ -2150,11 +2150,11 @@ Public Class LabelOptionsService
 
                                 'updateflgが立つようにする
                                 For jcount1 As Integer = 0 To drTarget.Length - 1
-                                    Dim sPram As String
+                                    Dim sColumnName As String
                                     For i As Integer = 1 To 3
                                         For jCount2 As Integer = 0 To htitemDetail(i).Count - 1
-                                            sPram = htitemDetail(i).Keys(jCount2).ToString
-                                            drTarget(jcount1)(sPram) = htitemDetail(i).Item(sPram)
+                                            sColumnName = htitemDetail(i).Keys(jCount2).ToString
+                                            drTarget(jcount1)(sColumnName) = htitemDetail(i).Item(sColumnName)
                                         Next
                                     Next
                                     drTarget(jcount1)("updateflg") = "1"
@@ -2236,7 +2236,7 @@ Public Class LabelOptionsService
         Dim sql As New StringBuilder
 
         Dim TableName As String
-        Dim itemNo As String
+        Dim columnName As String
         Dim StrCamma As String
 
         ' Index 0 is empty, so iTable must be 1, 2 or 3. htitemDetail uses the same numbering,
@@ -2249,8 +2249,8 @@ Public Class LabelOptionsService
 
         ' UpdateColumn must hold at least one entry, or the SET list would be empty.
         For i As Integer = 0 To UpdateColumn.Count - 1
-            itemNo = UpdateColumn.Keys(i).ToString
-            sql.AppendLine(" " & StrCamma & itemNo & " = " & SqlHelper.GetSqlCharForString(UpdateColumn(itemNo), False, True))
+            columnName = UpdateColumn.Keys(i).ToString
+            sql.AppendLine(" " & StrCamma & columnName & " = " & SqlHelper.GetSqlCharForString(UpdateColumn(columnName), False, True))
             StrCamma = ","
         Next
 
@@ -2347,18 +2347,18 @@ Public Class LabelOptionsService
     Private Function GetIsAvailableJuryo(ByVal yubinsbt As String) As String
         ' The clause starts with " and". Types 5, 9 and manual get no clause here, and type 5 has
         ' its weight set to 1000 in UpdateDB.
-        Dim sbWhere As String = String.Empty
+        Dim sWhere As String = String.Empty
         Select Case yubinsbt
             Case "1"
-                sbWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 3000)) "
+                sWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 3000)) "
             Case "2", "7"
-                sbWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 50)) "
+                sWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 50)) "
             Case "3", "8"
-                sbWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 4000)) "
+                sWhere = " and (shohin_jyuryo_amn is null or (not shohin_jyuryo_amn is null and shohin_jyuryo_amn <= 4000)) "
 
         End Select
 
-        Return sbWhere
+        Return sWhere
     End Function
 
     ''' <summary>
@@ -2371,17 +2371,17 @@ Public Class LabelOptionsService
     Public Function GetIsAvailableJuryoNG(ByVal yubinsbt As String) As String
         ' This is the complement of GetIsAvailableJuryo(String), without a leading "and". Other
         ' types get an empty string.
-        Dim sbWhere As String = String.Empty
+        Dim sWhere As String = String.Empty
         Select Case yubinsbt
             Case "1"
-                sbWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 3000 "
+                sWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 3000 "
             Case "2", "7"
-                sbWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 50 "
+                sWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 50 "
             Case "3", "8"
-                sbWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 4000 "
+                sWhere = " not shohin_jyuryo_amn is null and shohin_jyuryo_amn > 4000 "
         End Select
 
-        Return sbWhere
+        Return sWhere
     End Function
 
     ''' <summary>
@@ -2412,13 +2412,13 @@ Public Class LabelOptionsService
             End If
 
             '支社連携拠点取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
-            Dim out_Daibiki_Kbn_Standard_Shitei_Syudo As Boolean
-            Dim out_Daibiki_Kbn_Standard_data As New DataTable
+            Dim DaibikiKahi As Boolean
+            Dim dtT021TransmitDataZen As New DataTable
 
             Dim drT021Office As DataRow = Nothing
             Dim return_Daibiki_Code As String = String.Empty
             Dim dtT021TransmitData As New DataTable
-            Dim dtT021TransmitDataZen As New DataTable
+            Dim dtT021OfficeZen As New DataTable
 
 
             ' _GetDataForPrintNo produces "3" or "4", which land here. An empty input_kbn reaches
@@ -2491,9 +2491,9 @@ Public Class LabelOptionsService
 
                             '連動処理
                             '支店連携拠点取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
-                            out_Daibiki_Kbn_Standard_Shitei_Syudo = Biz.BizCommon.GetDaibikiKbnShitenCyokusetsu(argT070DpcPlnTrxHerData, drT021Office, dtT021TransmitData, dtT021TransmitDataZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Daibiki)
+                            DaibikiKahi = Biz.BizCommon.GetDaibikiKbnShitenCyokusetsu(argT070DpcPlnTrxHerData, drT021Office, dtT021TransmitData, dtT021OfficeZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Daibiki)
 
-                            If out_Daibiki_Kbn_Standard_Shitei_Syudo = False Then
+                            If DaibikiKahi = False Then
                                 retDaibikiMatomeKbn = "1"
                             Else
                                 If return_Daibiki_Code.Equals("2") _
@@ -2517,9 +2517,9 @@ Public Class LabelOptionsService
                             '〇遷移先が動態の場合
                             '旧動態処理
                             '動態取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
-                            out_Daibiki_Kbn_Standard_Shitei_Syudo = Biz.BizCommon.GetDaibikiKbnZenkoku(argT070DpcPlnTrxHerData, drT021Office, dtT021TransmitData, dtT021TransmitDataZen, out_Daibiki_Kbn_Standard_data, return_Daibiki_Code, Biz.BizCommon.GETKIND.Daibiki)
+                            DaibikiKahi = Biz.BizCommon.GetDaibikiKbnZenkoku(argT070DpcPlnTrxHerData, drT021Office, dtT021TransmitData, dtT021OfficeZen, dtT021TransmitDataZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Daibiki)
 
-                            If out_Daibiki_Kbn_Standard_Shitei_Syudo = False Then
+                            If DaibikiKahi = False Then
                                 retDaibikiMatomeKbn = "1"
                             Else
                                 If return_Daibiki_Code.Equals("2") _
@@ -2575,7 +2575,7 @@ Public Class LabelOptionsService
 
         ' Recalculates postage for each given row and writes the amounts to table 3 and the
         ' threshold weight to table 2. Callers pass only non-empty arrays.
-        Dim MaxCount As Integer = 0
+        Dim DoneCount As Integer = 0
         Dim AllCount As Integer = drs.Length
         Dim DispKoushin As Integer = 0
 
@@ -2592,7 +2592,7 @@ Public Class LabelOptionsService
             Dim ResultUnchin As Utility.IUnchinResult = CalculateUnchin(T070DpcPlnTrxHerData)
 
             Dim htUnchinResultH As New Hashtable
-            Dim htAddressH As New Hashtable
+            Dim htShikiiJyuryo As New Hashtable
 
             ' A zero or blank weight on a type other than manual or 9 cannot be priced, so every
             ' amount is zeroed.
@@ -2603,7 +2603,7 @@ Public Class LabelOptionsService
                 htUnchinResultH = SetUnchinResultNG()
 
                 If T070DpcPlnTrxHerData.Head.yubin_sbt <> "0" Then
-                    htAddressH.Add("shikii_jyuryo", "0")
+                    htShikiiJyuryo.Add("shikii_jyuryo", "0")
                 End If
 
             ElseIf ResultUnchin.Result = True AndAlso TypeOf ResultUnchin Is Utility.YuPackUnchinResult Then
@@ -2618,30 +2618,30 @@ Public Class LabelOptionsService
 
                 ' Only the Yubin result carries a threshold weight. YuPack results leave table 2
                 ' untouched.
-                htAddressH.Add("shikii_jyuryo", YuubinResult.sikichi_jyuryo_amn.ToString)
+                htShikiiJyuryo.Add("shikii_jyuryo", YuubinResult.sikichi_jyuryo_amn.ToString)
 
             Else
                 htUnchinResultH = SetUnchinResultNG()
                 If T070DpcPlnTrxHerData.Head.yubin_sbt <> "0" Then
-                    htAddressH.Add("shikii_jyuryo", "0")
+                    htShikiiJyuryo.Add("shikii_jyuryo", "0")
                 End If
 
             End If
             'T070
             UpdateTable(dAccess, 3, htUnchinResultH, "kanri_no = " & SqlHelper.GetSqlCharForString(Core.ReplaceNullValueAsString(dr("kanri_no"), String.Empty)))
             ' Rows are addressed by kanri_no directly, not through the work table.
-            If htAddressH.Count > 0 Then
-                UpdateTable(dAccess, 2, htAddressH, "kanri_no = " & SqlHelper.GetSqlCharForString(Core.ReplaceNullValueAsString(dr("kanri_no"), String.Empty)))
+            If htShikiiJyuryo.Count > 0 Then
+                UpdateTable(dAccess, 2, htShikiiJyuryo, "kanri_no = " & SqlHelper.GetSqlCharForString(Core.ReplaceNullValueAsString(dr("kanri_no"), String.Empty)))
             End If
 
-            MaxCount = MaxCount + 1
+            DoneCount = DoneCount + 1
 
             '進捗状況反映は10％刻みとする
-            If DispKoushin <> ((MaxCount * 100) \ AllCount \ 10) * 10 Then
+            If DispKoushin <> ((DoneCount * 100) \ AllCount \ 10) * 10 Then
                 ' Progress moves in 10 percent steps using integer division. With AllCount 7, rows
                 ' 1, 2 and 7 show 10, 20 and 100, and the message changes only when the step
                 ' changes. An empty drs never enters the loop, so AllCount 0 is never divided by.
-                DispKoushin = ((MaxCount * 100) \ AllCount \ 10) * 10
+                DispKoushin = ((DoneCount * 100) \ AllCount \ 10) * 10
                 argWaitingForm.SetMessage("一括変更処理中．．． " & DispKoushin.ToString.PadLeft(3, " "c) & "%")
             End If
         Next
@@ -2669,16 +2669,16 @@ Public Class LabelOptionsService
             data.Head.login_user_id = jp.pelrora.LabelPrintClient.Z01I01V01.Configuration.SystemContext.LoginUserID
         End If
 
-        Dim Param As Utility.IUnchinParameter
+        Dim unchinParam As Utility.IUnchinParameter
         Dim UnchinKahi As Boolean = False
 
-        Param = CreateUnchinParameter(data, UnchinKahi)
+        unchinParam = CreateUnchinParameter(data, UnchinKahi)
         ' When the calculation is not allowed, CalculateUnchinNG gets the same parameter.
         If UnchinKahi = True Then
-            Return Utility.UnchinCalculator.CalculateUnchin(Param)
+            Return Utility.UnchinCalculator.CalculateUnchin(unchinParam)
 
         End If
-        Return Utility.UnchinCalculator.CalculateUnchinNG(Param)
+        Return Utility.UnchinCalculator.CalculateUnchinNG(unchinParam)
 
     End Function
 
@@ -2770,7 +2770,7 @@ Public Class LabelOptionsService
 
                 Case "7"
                     Dim dtT021TransmitDataZen As New DataTable
-                    Dim drT021OfficeZen As New DataTable
+                    Dim dtT021OfficeZen As New DataTable
 
                     Dim drT070MemberLinDic As DataRow = Entity.T070MemberLinDic.GetMemberLinDic(data.Head.com_member_id, data.Head.com_pc_id, data.Head.login_user_id)
                     ' siten_ren_kahi_kbn "1" takes the codes from the branch office table, "2"
@@ -2780,14 +2780,14 @@ Public Class LabelOptionsService
 
                         '連動処理
                         '支店連携拠点取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
-                        DaibikiKahi = Biz.BizCommon.GetDaibikiKbnShitenCyokusetsu(data, drT021Office, dtT021TransmitData, drT021OfficeZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Unchin)
+                        DaibikiKahi = Biz.BizCommon.GetDaibikiKbnShitenCyokusetsu(data, drT021Office, dtT021TransmitData, dtT021OfficeZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Unchin)
 
                     ElseIf drT070MemberLinDic IsNot Nothing AndAlso drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "2" Then
                         '〇遷移先が動態の場合
 
                         '旧動態処理
                         '動態取得SQL（Select_Check共通）にて取得する（取得された文字列をそのままセット）
-                        DaibikiKahi = Biz.BizCommon.GetDaibikiKbnZenkoku(data, drT021Office, dtT021TransmitData, drT021OfficeZen, dtT021TransmitDataZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Unchin)
+                        DaibikiKahi = Biz.BizCommon.GetDaibikiKbnZenkoku(data, drT021Office, dtT021TransmitData, dtT021OfficeZen, dtT021TransmitDataZen, return_Daibiki_Code, Biz.BizCommon.GETKIND.Unchin)
 
                     Else
                         DaibikiKahi = False
@@ -2796,15 +2796,15 @@ Public Class LabelOptionsService
                     If DaibikiKahi = True Then
                         If drT070MemberLinDic("siten_ren_kahi_kbn").ToString = "1" Then
                             paramYP.kamotsushohin_cd = drT021Office("kamotsu_shohin_cd").ToString
-                            paramYP.EntCod = drT021OfficeZen.Rows(0)("ent_cod").ToString
-                            paramYP.BEsCod = drT021OfficeZen.Rows(0)("bes_cod").ToString
-                            paramYP.Dep001Cod = drT021OfficeZen.Rows(0)("dep001_cod").ToString
-                            paramYP.Dep002Cod = drT021OfficeZen.Rows(0)("dep002_cod").ToString
+                            paramYP.EntCod = dtT021OfficeZen.Rows(0)("ent_cod").ToString
+                            paramYP.BEsCod = dtT021OfficeZen.Rows(0)("bes_cod").ToString
+                            paramYP.Dep001Cod = dtT021OfficeZen.Rows(0)("dep001_cod").ToString
+                            paramYP.Dep002Cod = dtT021OfficeZen.Rows(0)("dep002_cod").ToString
 
                             '差出人→事業所請求先コード(複郵便事業所コード）
-                            If drT021OfficeZen.Rows.Count > 0 Then
-                                paramYP.sashidashi_ken_jis = drT021OfficeZen.Rows(0)("shop_cop_cd").ToString
-                                paramYP.sashidashi_shiku_jis = drT021OfficeZen.Rows(0)("shop_cd").ToString
+                            If dtT021OfficeZen.Rows.Count > 0 Then
+                                paramYP.sashidashi_ken_jis = dtT021OfficeZen.Rows(0)("shop_cop_cd").ToString
+                                paramYP.sashidashi_shiku_jis = dtT021OfficeZen.Rows(0)("shop_cd").ToString
                             End If
 
                         Else
@@ -2997,7 +2997,7 @@ Public Class LabelOptionsService
         Else
             ' Yubin pricing: UnchinKahi is set only for input_kbn "2" or "4" after a successful
             ' office lookup.
-            Dim Param As New Utility.YubinUnchinParameter
+            Dim paramYubin As New Utility.YubinUnchinParameter
 
             Dim drT021Office As DataRow = Nothing
             Dim dtT021TransmitData As New DataTable
@@ -3017,34 +3017,34 @@ Public Class LabelOptionsService
             End If
 
 
-            Param.hassou_ymd = data.Head.haisoyoteidd_ymd.Trim.Replace("/", String.Empty)
-            Param.com_member_id = data.Head.com_member_id
-            Param.com_pc_id = data.Head.com_pc_id
-            Param.login_group_id = data.Head.login_group_id
-            Param.login_user_id = data.Head.login_user_id
-            Param.yubin_sbt = data.Head.yubin_sbt
+            paramYubin.hassou_ymd = data.Head.haisoyoteidd_ymd.Trim.Replace("/", String.Empty)
+            paramYubin.com_member_id = data.Head.com_member_id
+            paramYubin.com_pc_id = data.Head.com_pc_id
+            paramYubin.login_group_id = data.Head.login_group_id
+            paramYubin.login_user_id = data.Head.login_user_id
+            paramYubin.yubin_sbt = data.Head.yubin_sbt
             'Bug-090_1
-            Param.yumail_spsiyo_kbn = "0"   'ゆうメール連携可否=缶0
+            paramYubin.yumail_spsiyo_kbn = "0"   'ゆうメール連携可否=缶0
             'Bug-090_1 end
-            Param.kakitome_security_sbt = data.Head.kakitome_security_sbt
-            Param.haitatsushitei_sbt = data.Head.haitatsushitei_sbt
-            Param.daibiki_sbt = data.Head.daibiki_sbt
-            Param.haiten_area = "0"
-            Param.haitatsushitei_yobi_sbt = "0"
+            paramYubin.kakitome_security_sbt = data.Head.kakitome_security_sbt
+            paramYubin.haitatsushitei_sbt = data.Head.haitatsushitei_sbt
+            paramYubin.daibiki_sbt = data.Head.daibiki_sbt
+            paramYubin.haiten_area = "0"
+            paramYubin.haitatsushitei_yobi_sbt = "0"
 
             ' Hyphens are removed before the postcode lookup: "123-4567" becomes "1234567".
             Dim todoke_yubin_no As String = data.Head.todoke_kokyaku_zip.Trim.Replace("-", String.Empty)
             Dim dtPostalCode As DataTable = Entity.T021PostalCodeList.SelectDataFromPostalCode(todoke_yubin_no)
             If dtPostalCode.Rows.Count > 0 Then
-                Param.jigyoshoshishobako_kbn = Utility.Core.ReplaceNullValueAsString(dtPostalCode.Rows(0)("BEsPrvMilBoxDiv"), String.Empty).Trim
+                paramYubin.jigyoshoshishobako_kbn = Utility.Core.ReplaceNullValueAsString(dtPostalCode.Rows(0)("BEsPrvMilBoxDiv"), String.Empty).Trim
             End If
 
             Dim SongaiYosyo_amn_STR As String = data.Head.songaiyosyo_amn.Trim
             Dim SongaiYosyo_amn As Integer = 0
             If Integer.TryParse(SongaiYosyo_amn_STR, NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, SongaiYosyo_amn) Then
-                Param.songaiyosyo_amn = SongaiYosyo_amn
+                paramYubin.songaiyosyo_amn = SongaiYosyo_amn
             Else
-                Param.songaiyosyo_amn = 0
+                paramYubin.songaiyosyo_amn = 0
             End If
 
             Dim juryo_amn_STR As String = data.Head.shohin_jyuryo_amn.Trim
@@ -3059,9 +3059,9 @@ Public Class LabelOptionsService
                     'Bug2300-29
                     If data.Head.yubin_sbt.Trim = "1" Then
                         '手動スマートレター
-                        Param.shohin_jyuryo_amn = 0
+                        paramYubin.shohin_jyuryo_amn = 0
                     Else
-                        Param.shohin_jyuryo_amn = shohin_jyuryo_amn
+                        paramYubin.shohin_jyuryo_amn = shohin_jyuryo_amn
                     End If
                 Else
                     ' Types 1, 3 and 8 above 1000 are passed as weight 0: 1200 becomes 0 and 1000
@@ -3071,46 +3071,46 @@ Public Class LabelOptionsService
                        data.Head.yubin_sbt = "8" Then
                         'スマートレターのとき
                         If shohin_jyuryo_amn > 1000 Then
-                            Param.shohin_jyuryo_amn = 0
+                            paramYubin.shohin_jyuryo_amn = 0
                         Else
-                            Param.shohin_jyuryo_amn = shohin_jyuryo_amn
+                            paramYubin.shohin_jyuryo_amn = shohin_jyuryo_amn
                         End If
                     Else
-                        Param.shohin_jyuryo_amn = shohin_jyuryo_amn
+                        paramYubin.shohin_jyuryo_amn = shohin_jyuryo_amn
                     End If
                 End If
             Else
-                Param.shohin_jyuryo_amn = 0
+                paramYubin.shohin_jyuryo_amn = 0
             End If
 
             Dim daibiki_shinadai_kingaku_STR As String = data.Head.daibiki_shinadai_kingaku.Trim
             Dim daibiki_shinadai_kingaku As Integer = 0
             If Integer.TryParse(daibiki_shinadai_kingaku_STR, NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, daibiki_shinadai_kingaku) Then
-                Param.daibiki_shinadai_kingaku = daibiki_shinadai_kingaku
+                paramYubin.daibiki_shinadai_kingaku = daibiki_shinadai_kingaku
             Else
-                Param.daibiki_shinadai_kingaku = 0
+                paramYubin.daibiki_shinadai_kingaku = 0
             End If
 
             If data.Head.yubin_sbt = "9" Then
                 'B025391-ゆうビン運賃計算-dEnd
                 '厚さ区分設定時、T070SigStgMstより取得した値を渡すように修正
                 Dim sKey As String = data.Head.size_kbn.Trim
-                Dim sSizeKbn As String = String.Empty
+                Dim sAtsusaSbt As String = String.Empty
 
                 ' The thickness code is looked up in code list "65", and its CONSTANT01 is passed.
                 ' A missing row passes an empty string.
                 Dim drT070SigStgMst As DataRow = Entity.T070SigStgMst.FindByPrimaryKey("65", sKey)
 
                 If Not drT070SigStgMst Is Nothing Then
-                    sSizeKbn = DBHelper.GetString(drT070SigStgMst("CONSTANT01")).Trim
+                    sAtsusaSbt = DBHelper.GetString(drT070SigStgMst("CONSTANT01")).Trim
                 End If
-                Param.atsusa_sbt = sSizeKbn
+                paramYubin.atsusa_sbt = sAtsusaSbt
             Else
-                Param.atsusa_sbt = "" '2014/12/16 ゆうパケットの場合は空文字を設定　追加
+                paramYubin.atsusa_sbt = "" '2014/12/16 ゆうパケットの場合は空文字を設定　追加
             End If
-            Param.teikeigaikikakugai_flg = data.Head.field_yobi03.Trim
+            paramYubin.teikeigaikikakugai_flg = data.Head.field_yobi03.Trim
 
-            Return Param
+            Return paramYubin
 
         End If
 
@@ -3310,8 +3310,8 @@ Public Class LabelOptionsService
         End If
 
         '事業所を取得
-        Dim toll As New Entity.T021Office
-        m_OfficeData = toll.GetT021OfficeData(lin_shop_cop_cd, lin_shop_cd)
+        Dim office As New Entity.T021Office
+        m_OfficeData = office.GetT021OfficeData(lin_shop_cop_cd, lin_shop_cd)
         m_lin_shop_cop_cd = lin_shop_cop_cd
         m_lin_shop_cd = lin_shop_cd
         Return m_OfficeData
