@@ -202,9 +202,9 @@ Public Class LabelOptionsService
     Public Function GetSelectT070DpcPlnTrxHerData() As DataTable
         ' Each of the three reads returns one part of the same record. They are keyed on
         ' primary_key and merged into the first table so that one row carries every column.
-        Dim T070DpcPlnTrxHer1 As New DataTable
-        Dim T070DpcPlnTrxHer2 As New DataTable
-        Dim T070DpcPlnTrxHer3 As New DataTable
+        Dim T070DpcPlnTrxHer1 As DataTable
+        Dim T070DpcPlnTrxHer2 As DataTable
+        Dim T070DpcPlnTrxHer3 As DataTable
 
         Dim sb As New StringBuilder
         ' Only records whose kanri_no was registered in the work table under this program id and
@@ -596,9 +596,7 @@ Public Class LabelOptionsService
         ' same instance sees those values unless SetFormParam is called again.
         SetFormParam(False)
 
-        Dim retData As Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData = _GetDataForPrintNo()
-
-        Return retData
+        Return _GetDataForPrintNo()
     End Function
 
 
@@ -607,8 +605,6 @@ Public Class LabelOptionsService
     ''' </summary>
     ''' <remarks></remarks>
     Function _GetDataForPrintNo() As Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData
-
-        Dim retData As Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData = Nothing
 
         Dim wkData As New Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData
 
@@ -693,9 +689,7 @@ Public Class LabelOptionsService
         'B027958
         wkData.Head.daibiki_matome_kbn = getDaibikiMatomeKbn(wkData)
 
-        retData = wkData
-
-        Return retData
+        Return wkData
     End Function
 
     ''' <summary>
@@ -754,7 +748,6 @@ Public Class LabelOptionsService
         ' codes 01, 02 and 03 map to '0', '1' and '2', so rows 01 and 03 give "'0','2'". Other
         ' codes are skipped, and an empty result means no insurance fits.
         Dim horei As String = String.Empty
-        Dim HoreiSbt As String = String.Empty
 
         Dim dt As New DataTable
         Dim sb As New System.Text.StringBuilder
@@ -806,9 +799,7 @@ Public Class LabelOptionsService
             End Try
         If query IsNot Nothing Then query.Dispose()
 
-        HoreiSbt = horei
-
-        Return HoreiSbt
+        Return horei
 
     End Function
 
@@ -824,7 +815,6 @@ Public Class LabelOptionsService
         Dim retDt As DataTable = Nothing
 
         Dim selectval As String = String.Empty
-        Dim HoreiSbt As String = String.Empty
         Dim strCodNo As String = String.Empty
         If m_form.chkPrintNo.Checked Then
             '保険券の場合、保険券の保険区分とサイズ区分の対応をチェック
@@ -953,8 +943,6 @@ Public Class LabelOptionsService
         Dim htitemDetail As Hashtable()
         Dim sWhereInput As String = String.Empty
         Dim sWherePrint As String = String.Empty
-        '次回以降もあるので、総件数はここに退避
-        Dim AllUpdateDataCount As Long = Me.m_SelectData.Rows.Count
 
         ' Every UpdateTable and UpdateUnchin call below runs inside this transaction.
         Dim dAccess As DataAccess = DataAccess.GetInstance()
@@ -1039,9 +1027,7 @@ Public Class LabelOptionsService
             ' Without one, each "other" option is applied separately further down.
             If Me.Param.chkPrintNo.Checked = True Then
                 '送り状種別を使用して、値を設定
-                Dim workData As New Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData
-
-                workData = _GetDataForPrintNo()
+                Dim workData As Entity.T070DpcPlnTrxHer.T070DpcPlnTrxData = _GetDataForPrintNo()
 
                 workData.Head.print_no = DBHelper.GetString(Me.Param.cmbPrintNo.SelectedValue).Trim
                 Dim sWhereHaitatsuShitei As String = String.Empty
@@ -1269,7 +1255,6 @@ Public Class LabelOptionsService
                 End If
 
                 'Update対象を求める
-                Dim YubinSbt As String = workData.Head.yubin_sbt
                 Dim stdData As DataRow = Nothing
                 Dim SongaiYosyo_amn_std As Decimal = 0
                 ' sbWhere_input is a DataTable.Select filter evaluated on m_SelectData in memory,
@@ -1279,7 +1264,7 @@ Public Class LabelOptionsService
 
                 ' Manual records are selected only for a manual mail type, and other records only
                 ' for other types.
-                If YubinSbt = "0" Then
+                If workData.Head.yubin_sbt = "0" Then
                     Dim dt As DataTable = Nothing
 
                     sbWhere_input.AppendLine(" yubin_sbt = '0' ")
@@ -1423,7 +1408,7 @@ Public Class LabelOptionsService
 
                     If workData.Head.daibiki_sbt = "1" Then
                         'B025902
-                        If daibiki_matome_kbn = CStr(2) Then
+                        If daibiki_matome_kbn = "2" Then
                             '日計短冊＝”1：発行する日計短冊集計コード＝”2：日付けを問わない)の場合
                             Dim sbWhere As New System.Text.StringBuilder
 
@@ -1641,11 +1626,10 @@ Public Class LabelOptionsService
                     '重量が指定されていない場合
                     If Me.Param.chkJuryo.Checked = False Then
                         '重量の範囲外はスキップ
-                        Dim JuryoWhere As String = GetIsAvailableJuryo(workData.Head.yubin_sbt)
                         ' The clause limits the stored weight by type: type 1 allows null or up to
                         ' 3000, types 2 and 7 up to 50, types 3 and 8 up to 4000. Other types get
                         ' no clause.
-                        sbWhere_input.AppendLine(JuryoWhere)
+                        sbWhere_input.AppendLine(GetIsAvailableJuryo(workData.Head.yubin_sbt))
                     End If
                 End If
 
@@ -2218,8 +2202,7 @@ Public Class LabelOptionsService
         sbWhere.AppendLine(" AND T070WrkTblFwdDat.value01=" & " T070DpcPlnTrxHer_@.kanri_no ")
         sbWhere.AppendLine(" ) ")
 
-        Dim wrkWhere As String = sbWhere.ToString
-        Return wrkWhere
+        Return sbWhere.ToString
 
     End Function
 
@@ -2710,8 +2693,6 @@ Public Class LabelOptionsService
             paramYP.BEsCod = ""
             paramYP.Dep001Cod = ""
             paramYP.Dep002Cod = ""
-            paramYP.sashidashi_ken_jis = String.Empty
-            paramYP.sashidashi_shiku_jis = String.Empty
             paramYP.sashidashi_ken_jis = String.Empty
             paramYP.sashidashi_shiku_jis = String.Empty
 
@@ -3278,8 +3259,8 @@ Public Class LabelOptionsService
     ''' <param name="argPROCESS_ID">処理ID</param>
     ''' <remarks></remarks>
     Public Function UpdateT070WrkTblFwdDat(ByVal argData As DataTable, ByVal argPROCESS_ID As String) As Boolean
-        ' The work table is cleared, filled and committed through the DataAccess obtained here,
-        ' not through the dAccess whose transaction UpdateDB rolls back on failure.
+        ' GetInstance hands back this thread's DataAccess, the one whose transaction UpdateDB
+        ' holds, so this Commit also commits what UpdateDB has written so far.
         Dim dAccess As DataAccess = DataAccess.GetInstance()
 
         Try
@@ -3326,7 +3307,6 @@ Public Class LabelOptionsService
     Public Function GetPrtLblCnfMst(ByVal comprintno As String) As DataTable
         ' Reads the label type for the current member, PC, group and user. Returns an empty table
         ' when none matches.
-        Dim ret As New DataTable
         Dim dt As New DataTable
         Dim sql As New StringBuilder
         Dim query As PreparedQuery = Nothing
@@ -3344,14 +3324,12 @@ Public Class LabelOptionsService
 
                 query = DataAccess.GetInstance().CreatePreparedQuery(sql.ToString())
                 query.Fill(dt)
-
-                ret = dt
             Catch ex As Exception
                 Throw ex
             End Try
         If query IsNot Nothing Then query.Dispose()
 
-        Return ret
+        Return dt
 
     End Function
 
