@@ -119,8 +119,7 @@ Partial Public Class DeliveryOptionsForm
 
                     ' "2" is the only value that triggers the amount checks below.
                     If moto_chaku_dai_sbt = "2" Then
-                        Dim data As New T070DpcPlnTrxHer.T070DpcPlnTrxData
-                        data = service.GetDataForPrintNo()
+                        Dim data As T070DpcPlnTrxHer.T070DpcPlnTrxData = service.GetDataForPrintNo()
                         If data.Head.yubin_sbt = "0" Then
                             Dim strDaibikiMatomeKbn As String = service.getDaibikiMatomeKbn(data)
                             Dim sb As New StringBuilder
@@ -180,8 +179,7 @@ Partial Public Class DeliveryOptionsForm
                         Return False
                     End If
 
-                    Dim data As New T070DpcPlnTrxHer.T070DpcPlnTrxData
-                    data = service.GetDataForPrintNo()
+                    Dim data As T070DpcPlnTrxHer.T070DpcPlnTrxData = service.GetDataForPrintNo()
                     If data.Head.yubin_sbt = "0" Then
                         ' The limits below are selected by data.Head.kakitome_security_sbt
                         ' from GetDataForPrintNo, not by the combo value read above. For
@@ -351,7 +349,7 @@ Partial Public Class DeliveryOptionsForm
                     ' Runs only while the size box is unchecked. In that case each record
                     ' keeps its stored size_kbn, which must fit the new cold type.
                     If chkSizeKbn.Checked = False Then
-                        Dim dtUnseiMst As DataTable
+                        Dim dtYpkSiz As DataTable
                         Dim YpkSizeCode As String = String.Empty
                         ' Maps horei_sbt to a T050YpkSiz key: "0" to "01", "1" to "02", "2" to
                         ' "03". Any other value leaves the key empty.
@@ -364,12 +362,12 @@ Partial Public Class DeliveryOptionsForm
                                 YpkSizeCode = "03"
                         End Select
 
-                        dtUnseiMst = T050YpkSiz.FindByPrimaryKey(YpkSizeCode)
+                        dtYpkSiz = T050YpkSiz.FindByPrimaryKey(YpkSizeCode)
                         Dim strinWhere As String = String.Empty
                         Dim strComma As String = String.Empty
                         ' Joins the VALUE column into a quoted list for "not in". For example,
                         ' rows 060 and 080 give '060','080'.
-                        For Each dr As DataRow In dtUnseiMst.Rows
+                        For Each dr As DataRow In dtYpkSiz.Rows
                             strinWhere = strinWhere & strComma & "'" & Core.ReplaceNullValueAsString(dr("VALUE"), String.Empty).Trim() & "'"
                             strComma = ","
                         Next
@@ -429,18 +427,18 @@ Partial Public Class DeliveryOptionsForm
                                 blnRequireKuko = True
                                 If Not (Core.ReplaceNullValueAsString(dtPrtLblCnf.Rows(0).Item("yupac_ofuku_shitei_kbn"), String.Empty).Equals("0")) Then
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" kukoriyo_kbn = '1' and fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" kukoriyo_kbn = '1' and fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されていないデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
 
                                 Else
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" kukoriyo_kbn = '1' and not fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" kukoriyo_kbn = '1' and not fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されているデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
@@ -465,18 +463,18 @@ Partial Public Class DeliveryOptionsForm
                                 blnRequireKuko = True
                                 If Not (Core.ReplaceNullValueAsString(dtPrtLblCnf.Rows(0).Item("yupac_ofuku_shitei_kbn"), String.Empty).Equals("0")) Then
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" leisure_kbn = '1' and fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" leisure_kbn = '1' and fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されていないデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
 
                                 Else
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" leisure_kbn = '1' and not fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" leisure_kbn = '1' and not fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されているデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
@@ -501,18 +499,18 @@ Partial Public Class DeliveryOptionsForm
                                 blnRequireKuko = True
                                 If Not (Core.ReplaceNullValueAsString(dtPrtLblCnf.Rows(0).Item("yupac_ofuku_shitei_kbn"), String.Empty).Equals("0")) Then
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" leisure_kbn = '2' and fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" leisure_kbn = '2' and fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されていないデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
 
                                 Else
 
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" leisure_kbn = '2' and not fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" leisure_kbn = '2' and not fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されているデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
@@ -547,9 +545,9 @@ Partial Public Class DeliveryOptionsForm
                                 '空港・レジャー任意の場合
 
                                 If Not blnBlank Then
-                                    Dim sbKohenku As New StringBuilder
-                                    sbKohenku.AppendLine(" not fukurosyuka_ymd is null ")
-                                    If service.CheckExists(sbKohenku.ToString) Then
+                                    Dim sbFukuro As New StringBuilder
+                                    sbFukuro.AppendLine(" not fukurosyuka_ymd is null ")
+                                    If service.CheckExists(sbFukuro.ToString) Then
                                         m_ErrorMsg.AppendLine("復路集荷日が設定されているデータが存在します。" & vbNewLine)
                                         m_ErrorCheck = True
                                     End If
@@ -625,7 +623,7 @@ Partial Public Class DeliveryOptionsForm
                             ' then Date.Parse must accept it. For example, 12345678 becomes
                             ' 1234/56/78 and fails. Any exception blocks with a warning and
                             ' moves focus to the box.
-                            Dim Strdate As Date = Date.Parse(DBHelper.GetInt(txtHassoYoteiYMD.Text.Replace("/", "")).ToString("####/##/##"))
+                            Date.Parse(DBHelper.GetInt(txtHassoYoteiYMD.Text.Replace("/", "")).ToString("####/##/##"))
                         End If
 
                     Catch ex As Exception
@@ -634,18 +632,12 @@ Partial Public Class DeliveryOptionsForm
                         Return False
                     End Try
 
-                    Dim dtMethod As String = "1"
                     Dim yubin_sbt As String = "0"
 
                     If chkPrintNo.Checked Then
                         yubin_sbt = Core.ReplaceNullValueAsString(cmbYubinSbt.SelectedValue, String.Empty).Trim()
                     Else
                         yubin_sbt = Core.ReplaceNullValueAsString(service.m_SelectData.Rows(0).Item("yubin_sbt"), String.Empty).Trim()
-                    End If
-                    If yubin_sbt = "0" Then
-                        dtMethod = "1"
-                    Else
-                        dtMethod = "2"
                     End If
 
                     '２-②．配達希望日が設定されている時は、在庫日数チェック
@@ -726,8 +718,8 @@ Partial Public Class DeliveryOptionsForm
                                 End If
                         End Select
                     Else
-                        ' Without chkPrintNo, each record keeps its own mail type, so every
-                        ' check here filters by the stored yubin_sbt.
+                        ' Without chkPrintNo, each record keeps its own mail type, so the first
+                        ' two checks here filter by the stored yubin_sbt.
                         If chkHaitatsuShiteiYMD1.Checked = False Then
                             Dim sbYubinSBt As New StringBuilder
 
@@ -774,7 +766,7 @@ Partial Public Class DeliveryOptionsForm
                     End If
 
                     Try
-                        Dim Strdate As Date = Date.Parse(DBHelper.GetInt(txtSyukkaKigenYMD.Text.Replace("/", "")).ToString("####/##/##"))
+                        Date.Parse(DBHelper.GetInt(txtSyukkaKigenYMD.Text.Replace("/", "")).ToString("####/##/##"))
                     Catch ex As Exception
                         MessageBox.Show("正しい日付を入力して下さい。", "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         txtSyukkaKigenYMD.SetFocus()
@@ -799,7 +791,6 @@ Partial Public Class DeliveryOptionsForm
                         Dim sbYubinSBt As New StringBuilder
 
                         If chkTochakuKigenYMD.Checked = False Then
-                            sbYubinSBt = New StringBuilder
                             sbYubinSBt.AppendLine(" yubin_sbt = '0' ")
                             sbYubinSBt.AppendLine(" and not tochaku_kigen_ymd is null ")
                             sbYubinSBt.AppendLine(" and tochaku_kigen_ymd < '" & txtSyukkaKigenYMD.Text.Trim().Replace("/", String.Empty).Replace("'", "''") & "'")
@@ -822,7 +813,7 @@ Partial Public Class DeliveryOptionsForm
                     End If
 
                     Try
-                        Dim Strdate As Date = Date.Parse(DBHelper.GetInt(txtTochakuKigenYMD.Text.Replace("/", "")).ToString("####/##/##"))
+                        Date.Parse(DBHelper.GetInt(txtTochakuKigenYMD.Text.Replace("/", "")).ToString("####/##/##"))
                     Catch ex As Exception
                         MessageBox.Show("正しい日付を入力して下さい。", "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         txtTochakuKigenYMD.SetFocus()
@@ -866,7 +857,6 @@ Partial Public Class DeliveryOptionsForm
                         Else
                             Dim sbYubinSBt As New StringBuilder
 
-                            sbYubinSBt = New StringBuilder
                             sbYubinSBt.AppendLine(" yubin_sbt = '0' ")
                             sbYubinSBt.AppendLine(" and not syukka_kigen_ymd is null ")
                             sbYubinSBt.AppendLine(" and syukka_kigen_ymd > '" & txtTochakuKigenYMD.Text.Trim().Replace("/", String.Empty).Replace("'", "''") & "'")
@@ -924,7 +914,6 @@ Partial Public Class DeliveryOptionsForm
 
                             End If
 
-                            sbHoreiSbt = New StringBuilder
 
                             ' Under SQL null rules, "not in" is unknown for a null horei_sbt,
                             ' so such rows are not flagged.
@@ -1035,7 +1024,6 @@ Partial Public Class DeliveryOptionsForm
                         Else
                             Dim sbYubinSBt As New StringBuilder
 
-                            sbYubinSBt = New StringBuilder
                             sbYubinSBt.AppendLine(" yubin_sbt = '0' ")
                             sbYubinSBt.AppendLine(" and not haisoyoteidd_ymd is null ")
                             sbYubinSBt.AppendLine(" and haisoyoteidd_ymd > '" & txtHaitatsuShiteiYMD1.Text.Trim().Replace("/", String.Empty).Replace("'", "''") & "'")
@@ -1097,7 +1085,6 @@ Partial Public Class DeliveryOptionsForm
                                     m_ErrorCheck = True
                                 End If
                             Else
-                                sbYubinSBt = New StringBuilder
                                 sbYubinSBt.AppendLine(" not haisoyoteidd_ymd is null ")
                                 sbYubinSBt.AppendLine(" and haisoyoteidd_ymd > '" & txtHaitatsuShiteiYMD2.Text.Trim().Replace("/", String.Empty).Replace("'", "''") & "'")
                                 If service.CheckExists(sbYubinSBt.ToString) Then
@@ -1116,7 +1103,6 @@ Partial Public Class DeliveryOptionsForm
                                     m_ErrorCheck = True
                                 End If
                             Else
-                                sbYubinSBt = New StringBuilder
                                 sbYubinSBt.AppendLine(" yubin_sbt in ('7','8') ")
                                 sbYubinSBt.AppendLine(" and not haisoyoteidd_ymd is null ")
                                 sbYubinSBt.AppendLine(" and haisoyoteidd_ymd > '" & txtHaitatsuShiteiYMD2.Text.Trim().Replace("/", String.Empty).Replace("'", "''") & "'")

@@ -265,8 +265,6 @@ Partial Public Class DeliveryOptionsForm
         If matchFlg Then
             cmbSizeKbn.SelectedValue = sizeValue
         End If
-        If (matchFlg = False) And (sizeValue.Trim <> String.Empty) Then
-        End If
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
@@ -287,9 +285,7 @@ Partial Public Class DeliveryOptionsForm
             Dim argRow As DataRow = Nothing
             Dim argfrmTable As New DataTable
             Dim argfrmKey As String = String.Empty
-            Dim dtPrint As New DataTable
-            Dim printNo As T070DpcPlnTrxHer.T070DpcPlnTrxData = New T070DpcPlnTrxHer.T070DpcPlnTrxData
-            printNo = service.GetDataForPrintNo()
+            Dim printNo As T070DpcPlnTrxHer.T070DpcPlnTrxData = service.GetDataForPrintNo()
             If printNo.Head.yubin_sbt = "9" Then
                 Dim whereSql As StringBuilder = New StringBuilder
                 Dim execFlg As Boolean = False
@@ -421,17 +417,17 @@ Partial Public Class DeliveryOptionsForm
             service.m_PrtLblCnfMstData = T070PrtLblCnfMst.GetPrintNoData(New T070DpcPlnTrxHer.T070DpcPlnTrxData, String.Empty)
         End If
 
-        Dim tmp As DataRow()
+        Dim convenienceRows As DataRow()
         Dim value As String = String.Empty
         Dim pre As String = String.Empty
         Dim sql As StringBuilder
         Dim preRow As DataRow
-        tmp = service.m_PrtLblCnfMstData.Select("convenience_uketori_kbn = '1'")
-        If tmp.Length > 0 Then
+        convenienceRows = service.m_PrtLblCnfMstData.Select("convenience_uketori_kbn = '1'")
+        If convenienceRows.Length > 0 Then
             '①検索対象の帳票キーがコンビニ受取情報の対象であるもの。
             value = String.Empty
             pre = String.Empty
-            For Each preRow In tmp
+            For Each preRow In convenienceRows
                 value = value + pre + "'" + Core.ReplaceNullValueAsString(preRow("comprint_no"), String.Empty).Replace("'", "''") + "'"
                 pre = ","
             Next
@@ -448,14 +444,14 @@ Partial Public Class DeliveryOptionsForm
         End If
         '②検索対象の帳票キーが一体受付（一体ピッキングID付き）「1：一体ピッキングID付き」の対象であるもの
         '対象の帳票キーが全て「1：一体ピッキングID付き」という訳ではない
-        Dim beforeBody As DataRow()
+        Dim ittaiRows As DataRow()
 
         '一体ピッキングID
-        beforeBody = service.m_PrtLblCnfMstData.Select("ittai_picking_kbn = '1'")
-        If beforeBody.Length > 0 Then
+        ittaiRows = service.m_PrtLblCnfMstData.Select("ittai_picking_kbn = '1'")
+        If ittaiRows.Length > 0 Then
             pre = String.Empty
             value = String.Empty
-            For Each preRow In beforeBody
+            For Each preRow In ittaiRows
                 value = value + pre + "'" + Core.ReplaceNullValueAsString(preRow("comprint_no"), String.Empty).Replace("'", "''") + "'"
                 pre = ","
             Next
@@ -471,11 +467,11 @@ Partial Public Class DeliveryOptionsForm
         End If
 
         '一体ID付き
-        beforeBody = service.m_PrtLblCnfMstData.Select("ittai_paid_kbn = '1'")
-        If beforeBody.Length > 0 Then
+        ittaiRows = service.m_PrtLblCnfMstData.Select("ittai_paid_kbn = '1'")
+        If ittaiRows.Length > 0 Then
             pre = String.Empty
             value = String.Empty
-            For Each preRow In beforeBody
+            For Each preRow In ittaiRows
                 value = value + pre + "'" + Core.ReplaceNullValueAsString(preRow("comprint_no"), String.Empty).Replace("'", "''") + "'"
                 pre = ","
             Next
@@ -489,9 +485,8 @@ Partial Public Class DeliveryOptionsForm
             End If
         End If
 
-        Dim dt As DataTable = Nothing
         Dim selectKey As New StringBuilder
-        dt = service.GetPrtLblCnfMst(Core.ReplaceNullValueAsString(cmbPrintNo.SelectedValue, String.Empty).Trim)
+        Dim dt As DataTable = service.GetPrtLblCnfMst(Core.ReplaceNullValueAsString(cmbPrintNo.SelectedValue, String.Empty).Trim)
         If dt.Rows.Count > 0 Then
             If cmbPrintNo.SelectedValue <> "SHITENRENKEI" Then
                 '支店入力 0:直接入力 ならば
@@ -546,9 +541,7 @@ Partial Public Class DeliveryOptionsForm
 
         service.SetFormParam(editBld)
 
-        Dim myac As Byd.Connection.DataAccess
-        myac = Byd.Connection.DataAccess.GetInstance
-        myac.Close()
+        Byd.Connection.DataAccess.GetInstance.Close()
 
         Dim form As WaitingForm
         form = New WaitingForm(Me)
@@ -572,8 +565,6 @@ Partial Public Class DeliveryOptionsForm
     End Sub
 
     Public Overrides Function ProcessWithWaitingForm(ByVal argWaitingForm As WaitingForm) As Boolean
-        Dim ret As Boolean
-        Dim positive As Boolean = True
         ' Cancel stays disabled for the whole update, so a run cannot be stopped part way
         ' through.
         argWaitingForm.SetCancelButtonEnabled(False)
@@ -583,10 +574,7 @@ Partial Public Class DeliveryOptionsForm
 
         ' Reset before each run so the count reported afterwards covers this run only.
         m_UpdateDataCount = 0
-        positive = service.UpdateDB(m_UpdateDataCount, argWaitingForm)
-
-        ret = positive
-        Return ret
+        Return service.UpdateDB(m_UpdateDataCount, argWaitingForm)
     End Function
 
     ''' <summary>
@@ -594,9 +582,7 @@ Partial Public Class DeliveryOptionsForm
     ''' list.
     ''' </summary>
     Public Sub SetPrintNoControl(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim tmpDto As New T070DpcPlnTrxHer.T070DpcPlnTrxData
-        tmpDto = service.GetDataForPrintNo()
-        service.SetPrintNoControl(tmpDto, cmbPrintNo)
+        service.SetPrintNoControl(service.GetDataForPrintNo(), cmbPrintNo)
         Call setSize()
 
     End Sub
