@@ -127,8 +127,7 @@ Namespace Controls
             Dim sql As String = "SELECT code_no AS [VALUE], code_nm AS [TEXT] FROM T070CodMst" _
                 & " WHERE syscode1 = :syscode1 " & argWhere & argOrderBy
             ' DataAccess はスレッドごとの共有接続 (トランザクション中のこともある) なので閉じない。
-            Dim da As Byd.Connection.DataAccess = Byd.Connection.DataAccess.GetInstance()
-            Using q As Byd.Connection.PreparedQuery = da.CreatePreparedQuery(sql)
+            Using q As Byd.Connection.PreparedQuery = Byd.Connection.DataAccess.GetInstance().CreatePreparedQuery(sql)
                 q.SetString("syscode1", Trim(KBN_NAME))
                 q.Fill(table)
             End Using
