@@ -1,10 +1,10 @@
-''' <summary>One test a job (J1–J11 of the scope), through the screen as the program starts it.</summary>
+''' <summary>One test a job of the screen, through the screen as the program starts it.</summary>
 Public Class JobTests
 
     Private ReadOnly m_db As New TestDb()
 
     <Fact>
-    Public Sub J1_OpensWithHeaderListsAndDisabledOptions()
+    Public Sub OpensWithHeaderListsAndDisabledOptions()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    Assert.Equal("会員ID：M000000001", f.lblMemberID.Text)
@@ -30,7 +30,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J2_MailTypeChangeRebuildsDependentChoices()
+    Public Sub MailTypeChangeRebuildsDependentChoices()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
@@ -48,7 +48,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J3_PaymentChangeRebuildsRegistrationList()
+    Public Sub PaymentChangeRebuildsRegistrationList()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
@@ -67,7 +67,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_RegistrationChangeRebuildsColdList()
+    Public Sub RegistrationChangeRebuildsColdList()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
@@ -79,7 +79,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J5_LabelTypeChangeDecidesAllowedOptions()
+    Public Sub LabelTypeChangeDecidesAllowedOptions()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
@@ -97,7 +97,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J6_TickingEnablesAndUntickingDisablesAndClears()
+    Public Sub TickingEnablesAndUntickingDisablesAndClears()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkEtc.Checked = True
@@ -126,7 +126,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J7_CalendarButtonPutsTheChosenDateInTheField()
+    Public Sub CalendarButtonPutsTheChosenDateInTheField()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkEtc.Checked = True
@@ -140,17 +140,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J8_BulkChangeByLabelTypeUpdatesEveryShipmentAndPostage()
+    Public Sub BulkChangeByLabelTypeUpdatesEveryShipmentAndPostage()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
                    f.cmbYubinSbt.SelectedValue = "0"
                    f.cmbHoreiSbt.SelectedValue = "0"
                    f.cmbPrintNo.SelectedValue = "YP01"
-                   Using d As New Dialogs(DialogResult.Yes, DialogResult.OK)
-                       f.btnUpdate.PerformClick()
-                       Assert.Equal({"選択したデータを一括変更します。よろしいですか？", "4件中4件を更新しました。（更新できなかったデータ：0件）"}, d.Messages)
-                   End Using
+                   Assert.Equal({"選択したデータを一括変更します。よろしいですか？", "4件中4件を更新しました。（更新できなかったデータ：0件）"}, Ui.PressUpdate(f, DialogResult.Yes, DialogResult.OK))
                    Assert.True(f.IsDisposed)
                End Sub)
         Dim rows As DataTable = m_db.Shipments()
@@ -166,7 +163,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J9_BulkChangeOfOtherOptionsChangesOnlyThoseColumns()
+    Public Sub BulkChangeOfOtherOptionsChangesOnlyThoseColumns()
         Dim dispatch As Date = Date.Today.AddDays(1)
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
@@ -175,10 +172,7 @@ Public Class JobTests
                    f.txtHassoYoteiYMD.Text = dispatch.ToString("yyyy/MM/dd")
                    f.chkSizeKbn.Checked = True
                    f.cmbSizeKbn.SelectedValue = "080"
-                   Using d As New Dialogs(DialogResult.Yes, DialogResult.OK)
-                       f.btnUpdate.PerformClick()
-                       Assert.Equal("4件中4件を更新しました。（更新できなかったデータ：0件）", d.Messages.Last())
-                   End Using
+                   Assert.Equal("4件中4件を更新しました。（更新できなかったデータ：0件）", Ui.PressUpdate(f, DialogResult.Yes, DialogResult.OK).Last())
                    Assert.True(f.IsDisposed)
                End Sub)
         Dim rows As DataTable = m_db.Shipments()
@@ -193,15 +187,12 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_BlockingErrorStopsTheUpdate()
+    Public Sub BlockingErrorStopsTheUpdate()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
                    f.cmbHoreiSbt.SelectedValue = "0"
-                   Using d As New Dialogs(DialogResult.OK)
-                       f.btnUpdate.PerformClick()
-                       Assert.Equal({"送り状種別を選択してください。"}, d.Messages)
-                   End Using
+                   Assert.Equal({"送り状種別を選択してください。"}, Ui.PressUpdate(f, DialogResult.OK))
                    Assert.False(f.IsDisposed)
                    f.Close()
                End Sub)
@@ -209,7 +200,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J11_BackClosesWithoutChanges()
+    Public Sub BackClosesWithoutChanges()
         Ui.Run(Sub()
                    Dim f As DeliveryOptionsForm = Ui.OpenScreen()
                    f.chkPrintNo.Checked = True
