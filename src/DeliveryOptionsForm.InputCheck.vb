@@ -914,7 +914,6 @@ Partial Public Class DeliveryOptionsForm
 
                             End If
 
-
                             ' Under SQL null rules, "not in" is unknown for a null horei_sbt,
                             ' so such rows are not flagged.
                             sbHoreiSbt.AppendLine(" not horei_sbt in (" & strhorei_sbt & ")")
